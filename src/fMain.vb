@@ -385,11 +385,11 @@ Public Class fMain
                     'Check not to show Symbols-Directory
                     'Check not to show Vorlagen-Directory
 
-                    If Not tmpPath.ToUpper = txt_ProgramPath.Text.ToUpper & "\SYMBOLS" AndAlso
-                       Not tmpPath.ToUpper = txt_ProgramPath.Text.ToUpper & "\VORLAGEN" Then
+                    If Not tmpPath.ToUpper = txt_ProgramPath.Text.ToUpper & DirectorySeparatorChar & "SYMBOLS" AndAlso
+                       Not tmpPath.ToUpper = txt_ProgramPath.Text.ToUpper & DirectorySeparatorChar & "VORLAGEN" Then
 
                         Dim tmpXMLApp As New WebRegister.ApplicationInfo
-                        Dim tmpFolderName As String = tmpPath.Replace(Path.GetDirectoryName(tmpPath), "").Replace("\", "")
+                        Dim tmpFolderName As String = tmpPath.Replace(Path.GetDirectoryName(tmpPath), "").Replace(DirectorySeparatorChar, "")
                         tmpXMLApp.AppFolders = tmpFolderName ' tmpFolderName
                         tmpXMLApp.AppName = tmpFolderName ' tmpFolderName
                         tmpXMLApp.HideFromUpdate = True
