@@ -73,6 +73,7 @@ Public Class fMain
                         If CBool(tmpRow.Cells("colupdate").Value) Then
                             Dim fileType As String = "" ' "Files" or "Actions"
                             UpdateApplication(txt_ProgramPath.Text, tmpRow.DataBoundItem)
+                            If IsDisposed Then Exit For
                         End If
                     Next tmpRow
                 End If

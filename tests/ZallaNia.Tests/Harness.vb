@@ -1,8 +1,6 @@
 Imports System.Reflection
 Imports System.Threading
 
-<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
-
 Public Module Harness
     Private ReadOnly serviceData As String = Path.Combine(Path.GetTempPath(), "zallania-tests-customers.txt")
     Private serviceStarted As Boolean
