@@ -473,7 +473,7 @@ Public Class fMain
                 For Each tmpFolderName As String In tmpAppFolder.Split(";")
                     Dim tmpFolderPath As String = My.Computer.FileSystem.CombinePath(txt_ProgramPath.Text, tmpFolderName)
                     If My.Computer.FileSystem.DirectoryExists(tmpFolderPath) Then
-                        Dim tmpFiles = My.Computer.FileSystem.GetFiles(tmpFolderPath, FileIO.SearchOption.SearchTopLevelOnly, ("*.CUI*"))
+                        Dim tmpFiles = My.Computer.FileSystem.GetFiles(tmpFolderPath, FileIO.SearchOption.SearchTopLevelOnly, ("*.cui*"))
                         If Not tmpFiles Is Nothing AndAlso tmpFiles.Count > 0 Then
                             tmpMenu = True
                             Exit For

@@ -47,15 +47,19 @@ Public Module Harness
         Return form.dgApps.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells("AppName").Value) = appName)
     End Function
 
-    ' Runs a stand-in CAD process (stubs/fake-cad.sh) under that name while the action runs.
+    ' Runs a stand-in CAD process (stubs/fake-cad.sh) under that name while the action runs. A shell starts it and
+    ' waits for it, so that it is not this process's own child (Mono names those by their path) and is reaped.
     Public Sub WithCad(name As String, action As Action)
-        Dim cad As Process = Process.Start("sh", Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "fake-cad.sh") & " " & name & " 60")
+        Dim script As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "fake-cad.sh")
+        Dim shell As Process = Process.Start(New ProcessStartInfo("sh", "-c ""sh '" & script & "' " & name & " 60 & wait""") With {.UseShellExecute = False})
         Thread.Sleep(300)
         Try
             action()
         Finally
-            cad.Kill()
-            cad.WaitForExit()
+            For Each cad As Process In Process.GetProcessesByName(name)
+                cad.Kill()
+            Next
+            shell.WaitForExit()
         End Try
     End Sub
 
