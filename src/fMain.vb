@@ -660,7 +660,7 @@ Public Class fMain
         End Try
     End Function
     Private Sub cmdOpenMail_Click(sender As Object, e As EventArgs) Handles cmdOpenMail.Click
-        Process.Start("mailto:hotline@vendor.example")
+        If Environment.OSVersion.Platform = PlatformID.Unix Then Process.Start("xdg-open", "mailto:hotline@vendor.example") Else Process.Start("mailto:hotline@vendor.example")
     End Sub
     Private Sub cmdFernwartung_Click(sender As Object, e As EventArgs) Handles cmdFernwartung.Click
         '

@@ -33,6 +33,10 @@ Public Module Harness
     Public Function OpenMain(programPath As String, customer As String) As ZallaNia.fMain
         ZallaNia.My.MySettings.Default.ProgPathCurrent = programPath
         ZallaNia.My.MySettings.Default.as_txtCustomername = customer
+        Return ShowMain()
+    End Function
+
+    Public Function ShowMain() As ZallaNia.fMain
         Dim form As New ZallaNia.fMain
         form.Show()
         Application.DoEvents()
