@@ -4,9 +4,6 @@
 ' </auto-generated>
 '------------------------------------------------------------------------------
 
-Option Strict Off
-Option Explicit On
-
 Imports System.Web.Services
 Imports System.Web.Services.Protocols
 Imports System.Xml.Serialization
