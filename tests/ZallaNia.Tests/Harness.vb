@@ -81,19 +81,18 @@ Public Module Harness
     End Function
 End Module
 
-' Answers each message box the program shows, so that no test waits on one, and keeps their texts.
+' Answers Cancel to each message box the program shows, so that no test waits on one, and keeps their texts.
 Public Class MessageBoxes
     Implements IDisposable
 
     Public ReadOnly Texts As New List(Of String)
-    Public Answer As DialogResult = DialogResult.Cancel
     Private WithEvents watch As New Windows.Forms.Timer With {.Interval = 50, .Enabled = True}
 
     Private Sub Watch_Tick(sender As Object, e As EventArgs) Handles watch.Tick
         For Each box As Form In Application.OpenForms.Cast(Of Form)().ToArray()
             If box.GetType().Name = "MessageBoxForm" AndAlso box.DialogResult = DialogResult.None Then
                 Texts.Add(CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)))
-                box.DialogResult = Answer
+                box.DialogResult = DialogResult.Cancel
             End If
         Next
     End Sub
