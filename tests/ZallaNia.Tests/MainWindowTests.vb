@@ -8,6 +8,12 @@ Public Class MainWindowTests
             Select(Function(row) CStr(row.Cells("AppName").Value)).ToArray()
     End Function
 
+    ' Writes an executable shell script that runs this command.
+    Private Shared Sub WriteScript(file As String, command As String)
+        IO.File.WriteAllText(file, "#!/bin/sh" & vbLf & command & vbLf)
+        Process.Start("chmod", "+x " & file).WaitForExit()
+    End Sub
+
     ' Waits up to five seconds for a file that another process writes.
     Private Shared Function WaitForFile(file As String) As String
         For i As Integer = 1 To 50
@@ -83,6 +89,7 @@ Public Class MainWindowTests
         form.Close()
         ZallaNia.My.MySettings.Default.Save()
         ZallaNia.My.MySettings.Default.Reload()
+        ServeApps()
         form = ShowMain()
         Assert.Equal("Demo Customer", form.txt_CustomerName.Text)
         form.Close()
@@ -91,8 +98,7 @@ Public Class MainWindowTests
     <Fact>
     Public Sub MailHandsTheHotlineAddressToTheDesktop()
         Dim desktop As String = NewFolder()
-        File.WriteAllText(Path.Combine(desktop, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$@"" > """ & desktop & "/opened""" & vbLf)
-        Process.Start("chmod", "+x " & Path.Combine(desktop, "xdg-open")).WaitForExit()
+        WriteScript(Path.Combine(desktop, "xdg-open"), "echo ""$@"" > """ & desktop & "/opened""")
         Dim searchPath As String = Environment.GetEnvironmentVariable("PATH")
         Environment.SetEnvironmentVariable("PATH", desktop & ":" & searchPath)
         Try
@@ -109,8 +115,7 @@ Public Class MainWindowTests
     Public Sub RemoteMaintenanceStartsTheProgramBesideItElseShowsTheError()
         Dim program As String = Path.Combine(Path.GetDirectoryName(GetType(ZallaNia.fMain).Assembly.Location), "fvw_kV3.exe")
         Dim started As String = Path.Combine(NewFolder(), "started")
-        File.WriteAllText(program, "#!/bin/sh" & vbLf & "echo yes > """ & started & """" & vbLf)
-        Process.Start("chmod", "+x " & program).WaitForExit()
+        WriteScript(program, "echo yes > """ & started & """")
         Dim form = OpenMain(NewFolder(), "")
         Using boxes As New MessageBoxes
             form.cmdFernwartung.PerformClick()
