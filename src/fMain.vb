@@ -88,7 +88,8 @@ Public Class fMain
                                 IO.Path.Combine(My.Application.Info.DirectoryPath, "Getcode.dcl"),
                                 tmpDCLPath)
                     Catch ex As Exception
-
+                        ShowMsgBox("Fehler beim Kopieren der GetCode.dcl (" & ex.Message & ")",
+                                   "Error copying GetCode.dcl (" & ex.Message & ")")
                     End Try
                 End If
 
@@ -171,13 +172,14 @@ Public Class fMain
     End Sub
     <DebuggerHidden>
     Private Function GetSupportPaths(acadapp As Object) As String
-        Dim tmpSupportPaths As String = ""
+        Dim tmpSupportPaths As String = Nothing
         Dim cnt As Integer = 0
-        While tmpSupportPaths = String.Empty AndAlso cnt < 10
+        While tmpSupportPaths Is Nothing AndAlso cnt < 10
             Try
                 tmpSupportPaths = acadapp.Preferences.Files.SupportPath
             Catch ex As Exception
                 cnt += +1
+                If cnt = 10 Then Throw
                 System.Threading.Thread.Sleep(100)
             End Try
         End While
@@ -495,7 +497,7 @@ Public Class fMain
                     tmpWebDirectory = tmpFolderName.Replace("_$IGNORE$", "")
 
                     For Each tmpStr As String In tmpFolderName.Replace("\", "/").Split("/")
-                        If Not tmpStr.ToUpper.EndsWith("_$IGNORE$") Then tmpLocalDirectory = tmpLocalDirectory & tmpStr
+                        If Not tmpStr.ToUpper.EndsWith("_$IGNORE$") Then tmpLocalDirectory = IO.Path.Combine(tmpLocalDirectory, tmpStr)
                     Next
                     tmpLocalDirectory = IO.Path.Combine(ISHAcadAppsBasePath, tmpLocalDirectory)
                 Else

@@ -41,9 +41,12 @@ End Class
 
 Public Class CadFiles
     Private supportPathValue As String = "C:\CAD\Support"
+    ' Set by a test: the CAD stays busy and rejects each read of the support path, as a working CAD does.
+    Public Shared Busy As Boolean
 
     Public Property SupportPath As String
         Get
+            If Busy Then Throw New COMException("Call was rejected by callee.")
             Return supportPathValue
         End Get
         Set(value As String)

@@ -37,6 +37,28 @@ Public Class InstallTests
     End Sub
 
     <Fact>
+    Public Sub ABusyCadKeepsItsSupportPathAndTheUserIsTold()
+        ServeApps("Demo|102|DemoPipe|1.7|1|https://demopipe.example|PipeTools")
+        Environment.SetEnvironmentVariable("ALLUSERSPROFILE", NewFolder())
+        Dim apps As String = NewFolder("PipeTools/Pipe_24_00_x64.cui")
+        Dim form = OpenMain(apps, "Demo")
+        form.cmdInstallAll.PerformClick()
+        Dim output As String = ""
+        CadFiles.Busy = True
+        Try
+            Using boxes As New MessageBoxes
+                WithCad("acad", Sub() output = CadOutput(AddressOf form.cmdInstallUpdate.PerformClick))
+                Assert.Equal({"Error adding support path (Call was rejected by callee.)"}, boxes.Texts)
+            End Using
+        Finally
+            CadFiles.Busy = False
+        End Try
+        Assert.DoesNotContain("SupportPath", output)
+        Assert.Contains("MenuGroups.Load " & Path.Combine(apps, "PipeTools", "Pipe_24_00_x64.cui"), output)
+        form.Close()
+    End Sub
+
+    <Fact>
     Public Sub UpdateRefusesWhileTheCadRuns()
         ServeApps("Demo|101|DemoPlan|2.4|3|https://demoplan.example|DemoPlan")
         Environment.SetEnvironmentVariable("ISH_UPDATE_SERVER", NewFolder("AcadApps/DemoPlan/new.lsp"))
