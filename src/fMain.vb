@@ -176,7 +176,7 @@ Public Class fMain
         Dim cnt As Integer = 0
         While tmpSupportPaths Is Nothing AndAlso cnt < 10
             Try
-                tmpSupportPaths = acadapp.Preferences.Files.SupportPath
+                tmpSupportPaths = acadapp.Preferences.Files.SupportPath & ""
             Catch ex As Exception
                 cnt += +1
                 If cnt = 10 Then Throw
