@@ -1,7 +1,8 @@
 Public Class InstallTests
 
     ' Ticks Install on the rows with menus and presses Install/Update while the stand-in CAD runs; returns what it printed.
-    Private Shared Function InstallInto(cad As String, apps As String, profile As String) As String()
+    ' The message boxes shown on the way must be these (none by default).
+    Private Shared Function InstallInto(cad As String, apps As String, profile As String, ParamArray boxTexts As String()) As String()
         ServeApps("Demo|101|DemoPlan|2.4|3|https://demoplan.example|DemoPlan",
                   "Demo|102|DemoPipe|1.7|1|https://demopipe.example|PipeTools")
         Environment.SetEnvironmentVariable("ALLUSERSPROFILE", profile)
@@ -10,7 +11,7 @@ Public Class InstallTests
         Dim output As String = ""
         Using boxes As New MessageBoxes
             WithCad(cad, Sub() output = CadOutput(AddressOf form.cmdInstallUpdate.PerformClick))
-            Assert.Empty(boxes.Texts)
+            Assert.Equal(boxTexts, boxes.Texts)
         End Using
         form.Close()
         Return output.Split({Environment.NewLine}, StringSplitOptions.RemoveEmptyEntries)
@@ -38,24 +39,14 @@ Public Class InstallTests
 
     <Fact>
     Public Sub ABusyCadKeepsItsSupportPathAndTheUserIsTold()
-        ServeApps("Demo|102|DemoPipe|1.7|1|https://demopipe.example|PipeTools")
-        Environment.SetEnvironmentVariable("ALLUSERSPROFILE", NewFolder())
         Dim apps As String = NewFolder("PipeTools/Pipe_24_00_x64.cui")
-        Dim form = OpenMain(apps, "Demo")
-        form.cmdInstallAll.PerformClick()
-        Dim output As String = ""
         CadFiles.Busy = True
         Try
-            Using boxes As New MessageBoxes
-                WithCad("acad", Sub() output = CadOutput(AddressOf form.cmdInstallUpdate.PerformClick))
-                Assert.Equal({"Error adding support path (Call was rejected by callee.)"}, boxes.Texts)
-            End Using
+            Assert.Equal({"MenuGroups.Load " & Path.Combine(apps, "PipeTools", "Pipe_24_00_x64.cui")},
+                         InstallInto("acad", apps, NewFolder(), "Error adding support path (Call was rejected by callee.)"))
         Finally
             CadFiles.Busy = False
         End Try
-        Assert.DoesNotContain("SupportPath", output)
-        Assert.Contains("MenuGroups.Load " & Path.Combine(apps, "PipeTools", "Pipe_24_00_x64.cui"), output)
-        form.Close()
     End Sub
 
     <Fact>
