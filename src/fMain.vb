@@ -178,7 +178,7 @@ Public Class fMain
             Try
                 tmpSupportPaths = acadapp.Preferences.Files.SupportPath & ""
             Catch ex As Exception
-                cnt += +1
+                cnt += 1
                 If cnt = 10 Then Throw
                 System.Threading.Thread.Sleep(100)
             End Try
@@ -224,7 +224,6 @@ Public Class fMain
             InsertSupportpath(ISHPath, acadapp)
             '
             Dim tmpAcadVersion As String = acadapp.Version.Split(" ")(0).Replace("s", "") ' 19.0
-            tmpAcadVersion = tmpAcadVersion
             '
             Dim CUIVersion As Integer = tmpAcadVersion.Split(".")(0)  ' Version 1900 (=>19.*
             Dim CUIRelease As Integer = tmpAcadVersion.Split(".")(1)
@@ -296,7 +295,6 @@ Public Class fMain
 
             '
             Dim tmpAcadVersion As String = acadapp.Version.Split(" ")(0).Replace("s", "") ' 18.1
-            tmpAcadVersion = tmpAcadVersion
             '
             Dim CUIVersion As Integer = tmpAcadVersion.Split(".")(0)  ' Version 18
             Dim CUIRelease As Integer = tmpAcadVersion.Split(".")(1)
