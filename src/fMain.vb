@@ -71,7 +71,6 @@ Public Class fMain
                     'Updates
                     For Each tmpRow As DataGridViewRow In dgApps.Rows
                         If CBool(tmpRow.Cells("colupdate").Value) Then
-                            Dim fileType As String = "" ' "Files" or "Actions"
                             UpdateApplication(txt_ProgramPath.Text, tmpRow.DataBoundItem)
                             If IsDisposed Then Exit For
                         End If
@@ -358,7 +357,6 @@ Public Class fMain
         '
         Try
             dgApps.AutoGenerateColumns = False
-            Dim tmpAppList As New List(Of WebRegister.ApplicationInfo)
             Dim tmpAppDic As New Dictionary(Of String, WebRegister.ApplicationInfo)
 
             'Get Apps from DB
@@ -391,10 +389,9 @@ Public Class fMain
 
                         Dim tmpXMLApp As New WebRegister.ApplicationInfo
                         Dim tmpFolderName As String = tmpPath.Replace(Path.GetDirectoryName(tmpPath), "").Replace(DirectorySeparatorChar, "")
-                        tmpXMLApp.AppFolders = tmpFolderName ' tmpFolderName
-                        tmpXMLApp.AppName = tmpFolderName ' tmpFolderName
+                        tmpXMLApp.AppFolders = tmpFolderName
+                        tmpXMLApp.AppName = tmpFolderName
                         tmpXMLApp.HideFromUpdate = True
-                        tmpAppList.Add(tmpXMLApp)
 
                         'Check if App already known
                         Dim AppKnown As Boolean = False
@@ -420,8 +417,7 @@ Public Class fMain
             End If
             '
             'BIND TO DATASOURCE
-            Dim tmpAppList2() As WebRegister.ApplicationInfo = tmpAppDic.Values.ToArray
-            dgApps.DataSource = getAppsListSorted(tmpAppList2)
+            dgApps.DataSource = getAppsListSorted(tmpAppDic.Values.ToArray)
             '
         Catch ex As Exception
             MsgBox("Es ist ein Fehler beim aktualisieren der Applikationsliste aufgetreten" & vbCrLf & ex.Message)
@@ -465,7 +461,6 @@ Public Class fMain
         Dim tmpMenu As Boolean = False
         If Not Row Is Nothing AndAlso Not Row.DataBoundItem Is Nothing Then
             Dim tmpAppFolder As String = CType(Row.DataBoundItem, WebRegister.ApplicationInfo).AppFolders
-            Dim CheckCell As DataGridViewCell = Row.Cells(pCellIndexToWatch)
             '
             If String.IsNullOrEmpty(tmpAppFolder) Then
                 tmpMenu = False
@@ -582,9 +577,7 @@ Public Class fMain
             strText = strText & "Name: " & RegName & vbCrLf
             '
             'entry in the file:
-            Dim strTextANSI As String = strText
             '
-            strTextANSI = strText
             Dim tmpFile As String = Replace(AppNr & "_" & ApplVersion & "_" & GetHDDSerial(), ".", "") & ".ISHCod"
             tmpFile = IO.Path.Combine(Path.Combine(Environment.GetEnvironmentVariable("ALLUSERSPROFILE"), "Example Engineering\" & AppNr & "_ISH_AcadInstaller") & "\", tmpFile)
 
@@ -626,7 +619,6 @@ Public Class fMain
             Dim objWMIService = New System.Management.ManagementObjectSearcher("Select * From Win32_OperatingSystem")
             Dim objItem As System.Management.ManagementObject
             Dim colItems As System.Management.ManagementObjectCollection = objWMIService.Get()
-            Dim strComputerName As String = String.Empty
             For Each objItem In colItems
                 tmpWindowsID = CStr(objItem("Serialnumber"))
                 Exit For 'kann nogmals eine Searc geben
