@@ -33,7 +33,7 @@ Public Class fMain
     Private Sub cmdInstallUpdate_Click(sender As Object, e As EventArgs) Handles cmdInstallUpdate.Click
         '
         Try
-            Dim CADRunning As Boolean = True ' True if CAD is running
+            Dim CADClosed As Boolean = True ' False if CAD is still running after the requests to close it
             '
             Dim tmpAppCount As Integer = 0
             For Each tmpRow As DataGridViewRow In dgApps.Rows
@@ -56,7 +56,7 @@ Public Class fMain
                         For Each tmpProc As Process In ProcList
                             If Not tmpProc.HasExited Then 'Check if CAD is open
                                 If i = 0 Then
-                                    CADRunning = False
+                                    CADClosed = False
                                 Else
                                     ShowMsgBox("Bitte schliessen Sie Ihr CAD Programm um die Updates durchzuführen (" & tmpProc.MainWindowTitle & ").",
                                                "Please close the CAD-application to execute the update (" & tmpProc.MainWindowTitle & ").")
@@ -67,7 +67,7 @@ Public Class fMain
                     Next i
                 End If
 
-                If CADRunning Then
+                If CADClosed Then
                     'Updates
                     For Each tmpRow As DataGridViewRow In dgApps.Rows
                         If CBool(tmpRow.Cells("colupdate").Value) Then
@@ -79,7 +79,7 @@ Public Class fMain
             End If
 
             'GetCode.dcl
-            If CADRunning Then
+            If CADClosed Then
                 Dim tmpDCLPath As String = IO.Path.Combine(txt_ProgramPath.Text, "GetCode.dcl")
                 If Not IO.File.Exists(tmpDCLPath) Then
                     Try
@@ -99,9 +99,9 @@ Public Class fMain
                     If CBool(tmpRow.Cells("InstallAcad").Value) Then tmpAcadCount += 1
                 Next
                 If tmpAcadCount > 0 Then
-                    Dim CADAddOn As Boolean = True 'When True, the AutoCAD-Instance is open and it will stay open
+                    Dim WaitForCAD As Boolean = True 'When True, keep looking for one running CAD instance to install into
 
-                    While CADAddOn
+                    While WaitForCAD
                         ProcList = New List(Of Process)
                         For Each tmpProc As Process In Process.GetProcesses()
                             If tmpProc.ProcessName.ToLower = "acad" Then
@@ -116,14 +116,14 @@ Public Class fMain
                                     LoadApp_Acad(AcadAPP, tmpRow.DataBoundItem, txt_ProgramPath.Text)
                                 End If
                             Next tmpRow
-                            CADAddOn = False
+                            WaitForCAD = False
                         ElseIf ProcList.Count > 1 Then
                             If getMsgBoxResult(MsgBoxStyle.OkCancel, "Zur Installation darf nur eine AutoCAD-Instanz laufen",
-                                                                     "Only one instance of your CAD-application should be activate to continue the installation.") = MsgBoxResult.Cancel Then CADAddOn = False
+                                                                     "Only one instance of your CAD-application should be activate to continue the installation.") = MsgBoxResult.Cancel Then WaitForCAD = False
                         End If
 
 
-                        If CADAddOn Then
+                        If WaitForCAD Then
                             ProcList = New List(Of Process)
                             For Each tmpProc As Process In Process.GetProcesses()
                                 If tmpProc.ProcessName.ToLower = "bricscad" Then
@@ -138,16 +138,16 @@ Public Class fMain
                                         LoadApp_Brics(AcadAPP, tmpRow.DataBoundItem, txt_ProgramPath.Text)
                                     End If
                                 Next tmpRow
-                                CADAddOn = False
+                                WaitForCAD = False
                             ElseIf ProcList.Count > 1 Then
                                 If getMsgBoxResult(MsgBoxStyle.OkCancel, "Zur Installation darf nur eine BricsCAD-Instanz laufen",
-                                                                         "Only one instance of your CAD-application should be activate to continue the installation.") = MsgBoxResult.Cancel Then CADAddOn = False
+                                                                         "Only one instance of your CAD-application should be activate to continue the installation.") = MsgBoxResult.Cancel Then WaitForCAD = False
                             End If
                         End If
 
                         If ProcList.Count = 0 Then
                             If getMsgBoxResult(MsgBoxStyle.OkCancel, "Bitte starten Sie Ihr CAD Programm mit dem gewünschten Profil und einer aktiven Zeichnung",
-                                                                     "Please start your CAD-Application with the profile you use and make sure one drawing is active.") = MsgBoxResult.Cancel Then CADAddOn = False
+                                                                     "Please start your CAD-Application with the profile you use and make sure one drawing is active.") = MsgBoxResult.Cancel Then WaitForCAD = False
                         End If
                     End While
 
@@ -525,7 +525,7 @@ Public Class fMain
         End With
         Return tmpUpdCfg
     End Function
-    Private Sub cmdUpdateAll_Click_1(sender As Object, e As EventArgs) Handles cmdUpdateAll.Click
+    Private Sub cmdUpdateAll_Click(sender As Object, e As EventArgs) Handles cmdUpdateAll.Click
         '
         If Not dgApps.Rows Is Nothing AndAlso dgApps.Rows.Count > 0 Then
             For Each tmpRow As DataGridViewRow In dgApps.Rows
